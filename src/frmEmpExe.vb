@@ -419,12 +419,10 @@ Public Class frmEmpExe
             lIni.GetValue(gKeys(8), litsXmlRet.PROXY)
             lIni.GetValue(gKeys(9), litsXmlRet.PWORD)
             lIni.GetValue(gKeys(10), litsXmlRet.UNAME)
-            ' CSV is assigned only for a .csv file in CSV mode. Otherwise it is not assigned here,
-            ' and litsXmlRet keeps the value from any earlier run.
-            If lbooCSV = True And _
-                (Path.GetExtension(Me.txtXmlFileName.Text).ToUpper = ".CSV") Then
-                litsXmlRet.CSV = lbooCSV
-            End If
+            ' CSV is True only for a .csv file in CSV mode, so an XML file after a CSV file is
+            ' read as XML again.
+            litsXmlRet.CSV = lbooCSV And _
+                (Path.GetExtension(Me.txtXmlFileName.Text).ToUpper = ".CSV")
             litsXmlRet.ValOnly = Me.chkValOnly.Checked
             theLog.LogAny("Sending " & lstrXMLFileName & " to Import function")
             ' Import returns False when it succeeds and True when it fails. The branches below
