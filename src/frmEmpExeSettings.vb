@@ -125,6 +125,7 @@ Partial Public Class frmEmpExeSettings
                         ' dialog is not reopened.
                         chkEncrypt.Checked = True
                     End If
+                    frmNewPword.Dispose()
                 End If
             End If
         Catch ex As Exception
