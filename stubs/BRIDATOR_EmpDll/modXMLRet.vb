@@ -144,6 +144,7 @@ Public Class modXMLRet
         Using lMsg As New MailMessage(If(EMAIL <> "", EMAIL, lstrTaxOffice), lstrTaxOffice), lSmtp As New SmtpClient(SMTP)
             If EMAIL <> "" Then lMsg.ReplyToList.Add(EMAIL)
             lMsg.Subject = "Employer return " & strName
+            lMsg.Body = "The employer return " & strName & " is attached, encrypted."
             lMsg.Attachments.Add(New Attachment(OutputFile))
             lSmtp.Send(lMsg)
         End Using
