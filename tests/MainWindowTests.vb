@@ -113,7 +113,7 @@ Public Class MainWindowTests
         gERR_TEXT_S = ""
         Dim lSaid As List(Of String) = Nothing
         Dim strDir As String = NewFolder()
-        File.WriteAllText("CybeDor.ini", "#" & vbCrLf & "FILE_PATH=" & vbCrLf & "OUTPUT_TYPE=abc" & vbCrLf)
+        File.WriteAllText("CybeDor.ini", IniText("OUTPUT_TYPE=abc"))
         Dim lForm As New frmEmpExe
         lSaid = Run(AddressOf lForm.Show, Nothing, Click("An error occured in OnLoad on CybeDor.frmEmpExe", "Ignore"))
         lForm.Close()

@@ -104,6 +104,11 @@ Friend Module Ui
         Return strDir
     End Function
 
+    ''' <summary>The text of a CybeDor.ini, plain, holding these "KEY=value" lines.</summary>
+    Function IniText(ByVal ParamArray strLines As String()) As String
+        Return "#" & vbCrLf & "FILE_PATH=" & vbCrLf & String.Join(vbCrLf, strLines) & vbCrLf
+    End Function
+
     ''' <summary>
     ''' Opens a main window in a new folder whose CybeDor.ini holds strIni, runs test on it and closes it.
     ''' </summary>
@@ -116,6 +121,10 @@ Friend Module Ui
             Application.DoEvents()
             test(lForm, strDir)
         Finally
+            ' Under Mono a dialog left to the finalizer lays out its owner again, so that runs
+            ' while the main window is still there.
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
             lForm.Close()
             lForm.Dispose()
         End Try
