@@ -75,7 +75,7 @@ Partial Public Class frmEmpExeAbout
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmEmpExeAbout"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "About CybeDor"
         Me.ResumeLayout(False)
 
