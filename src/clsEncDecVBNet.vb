@@ -36,7 +36,7 @@ Public Class clsEncDecVBNet
             Dim intLen As Integer
             Dim lngSize As Long
             Dim lngBytesProcessed As Long
-            lngBytesProcessed = 8
+            lngBytesProcessed = 0
 
 
             lFin = New FileStream(lstrInFile, FileMode.Open, FileAccess.Read)
@@ -88,7 +88,7 @@ Public Class clsEncDecVBNet
             Dim intLen As Integer
             Dim lngSize As Long
             Dim lngBytesProcessed As Long
-            lngBytesProcessed = 8
+            lngBytesProcessed = 0
 
 
             lFin = New FileStream(lstrInFile, FileMode.Open, FileAccess.Read)
@@ -130,6 +130,7 @@ Public Class clsEncDecVBNet
                 lbooFailure = True
             End Try
         End Try
+        Return (lbooFailure)
 
     End Function
 

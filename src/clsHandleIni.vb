@@ -169,9 +169,10 @@ Public Class clsHandleIni
 	Public Function Save() As Boolean
 		' 
 		Dim strKey As String, strVal As String
+		Dim booFailed As Boolean
 
-		' The Finally block calls Encrypt even after an early return or a write failure, moving
-		' whatever the working copy holds into place.
+		' The Finally block calls Encrypt even after an early return, moving whatever the working
+		' copy holds into place. After a write failure the file is left as it was.
 		Try
 			theLog.LogEventsIn()
 
@@ -213,6 +214,7 @@ Public Class clsHandleIni
 			theLog.LogEventsOut()
 
 		Catch ex As Exception
+			booFailed = True
 			ITAXError()
 			theLog.LogEventsEx()
 			Return True
@@ -221,7 +223,7 @@ Public Class clsHandleIni
 			If lStrmWrtr IsNot Nothing Then lStrmWrtr.Close()
 
 			'encrypt or not and clean up
-			Encrypt()
+			If Not booFailed Then Encrypt()
 		End Try
     End Function
 #End Region
@@ -251,9 +253,9 @@ Public Class clsHandleIni
 				Return True
 			End If
 
-			' From here only keys found in the file remain. Save writes CStr(Nothing), which is
-			' "", for the others.
+			' From here the listed keys start empty and the file's values replace them.
 			lHashVals = New Hashtable
+			LoadHashTable()
 
 			'Open the file and read through each line.  If it is what we want,
 			'add it to the hashtable. Otherwise, ignore it.
@@ -278,13 +280,13 @@ Public Class clsHandleIni
 				'ok, so must have a key.  Let's break the line
 				'..into elements.  There can't be fewer than two
 				strEl = strLine.Split("=")
-				If strEl.Length <= 0 Then Continue Do
+				If strEl.Length < 2 Then Continue Do
 
 				'is it empty?  illegal if so..well, maybe that is ok
 				If strEl(0) = vbNullString And strEl(0) = "" Then Continue Do
 
 				'Save it to the hash table
-				lHashVals.Add(strEl(0), strEl(1))
+				lHashVals(strEl(0)) = strEl(1)
 			Loop
 
 			'before we go too far, check for an encryption switch
@@ -317,7 +319,7 @@ Public Class clsHandleIni
 #Region " Encrypt"
 	''' <summary>
 	''' Runs after every Save and Load. Only lstrPath remains afterwards, and the working copy is
-	''' deleted in both branches.
+	''' deleted in both branches, unless encrypting it fails.
 	''' </summary>
 	Private Function Encrypt() As Boolean
         '
@@ -336,7 +338,7 @@ Public Class clsHandleIni
 			If lbooEncrypt Then
 				Dim tmpClass As New clsEncDecVBNet(lstrPathTemp, _
 					lstrPath, True, "")
-				tmpClass.Encrypt()
+				If tmpClass.Encrypt() Then Return True
 			Else
 				'if the file is NOT to be encrypted then just leave it
 				'as an ini file and move/rename it to the correct name.
@@ -381,7 +383,11 @@ Public Class clsHandleIni
 			If lbooEncrypt Then
 				Dim tmpDecrypt As New clsEncDecVBNet(lstrPath, _
 					lstrPathTemp, True, "")
-				tmpDecrypt.Decrypt()
+				' A file that does not decrypt stays, and the values already read are kept.
+				If tmpDecrypt.Decrypt() Then
+					File.Delete(lstrPathTemp)
+					Return True
+				End If
 			Else
 				'just straight read look for the keys
 				lStrmRdr = Nothing
@@ -393,8 +399,9 @@ Public Class clsHandleIni
 				Do
 					strLine = lStrmRdr.ReadLine
 					If strLine Is Nothing Then Exit Do
-					' Plain text is recognised only by a line containing "FILE_PATH". A plain file
-					' without that key is handed to the decryptor.
+					' Plain text is recognised by a line containing "FILE_PATH". A plain file
+					' without that key is handed to the decryptor, and read as plain text when it
+					' does not decrypt.
 					If strLine.IndexOf(gKeys(eKEYS.eFILEPATH)) <> -1 Then
 						booEncrypted = False
 						Exit Do
@@ -405,8 +412,9 @@ Public Class clsHandleIni
 				If booEncrypted Then
 					Dim tmpDecrypt As New clsEncDecVBNet(lstrPath, _
 						lstrPathTemp, True, "")
-					tmpDecrypt.Decrypt()
-				Else
+					booEncrypted = Not tmpDecrypt.Decrypt()
+				End If
+				If Not booEncrypted Then
 					If File.Exists(lstrPathTemp) Then
 						File.Delete(lstrPathTemp)
 					End If
