@@ -34,7 +34,7 @@ Module modgITAXError
 	''' Shows the current Err state in a message box and returns the button pressed. A blank form or
 	''' module name defaults to the caller's type and method. The gERR_* globals persist between
 	''' calls, and a blank one is filled only when still empty, so a value from an earlier call is
-	''' reused until something clears it.
+	''' reused until something clears it. The description is cleared once the error is reported.
 	''' </summary>
 	Function ITAXError(Optional ByRef IN_Form As String = "", Optional ByRef IN_Module As String = "") As MsgBoxResult
 		'Standard error trapping routine.
@@ -163,9 +163,10 @@ Module modgITAXError
 						bytTmp = vbInformation + vbOKOnly
 				End Select
 
-				Return MsgBox(strError, bytTmp, strTmp)
+				ITAXError = MsgBox(strError, bytTmp, strTmp)
 			End If
 			gITAXErrorActive = False
+			gERR_TEXT_S = ""
 
 		Catch ex As Exception
 			MsgBox("Unexpected Error in ITAXError.", vbExclamation + vbOKOnly, "Error Control")

@@ -109,18 +109,15 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub UnexpectedErrorShowsTheErrorBox()
-        gITAXErrorActive = False
-        gERR_TEXT_S = ""
-        Dim lSaid As List(Of String) = Nothing
-        Dim strDir As String = NewFolder()
-        File.WriteAllText("CybeDor.ini", IniText("OUTPUT_TYPE=abc"))
-        Dim lForm As New frmEmpExe
-        lSaid = Run(AddressOf lForm.Show, Nothing, Click("An error occured in OnLoad on CybeDor.frmEmpExe", "Ignore"))
-        lForm.Close()
-        Assert.Contains("Error Number:", lSaid(0))
-        Assert.Contains("Error Source:", lSaid(0))
-        Assert.Contains("Error Description: " & vbTab & "Conversion from string ""abc""", lSaid(0))
-        gITAXErrorActive = False
-        gERR_TEXT_S = ""
+        For Each strValue As String In {"abc", "xyz"}
+            Dim strDir As String = NewFolder()
+            File.WriteAllText("CybeDor.ini", IniText("OUTPUT_TYPE=" & strValue))
+            Dim lForm As New frmEmpExe
+            Dim lSaid = Run(AddressOf lForm.Show, Nothing, Click("An error occured in OnLoad on CybeDor.frmEmpExe", "Ignore"))
+            lForm.Close()
+            Assert.Contains("Error Number:", lSaid(0))
+            Assert.Contains("Error Source:", lSaid(0))
+            Assert.Contains("Error Description: " & vbTab & "Conversion from string """ & strValue & """", lSaid(0))
+        Next
     End Sub
 End Class

@@ -53,6 +53,14 @@ Friend Module Ui
         Dim lSaid As New List(Of String)
         Dim lResults As New List(Of IAsyncResult)
         Dim booStop As Boolean = False
+        Dim dtLimit As Date = Now.AddSeconds(30)
+        ' Closing the open dialogs lets an act that waits on an unexpected window return.
+        Dim CloseDialogs As Action =
+            Sub()
+                For Each lForm As Form In Shown().Where(Function(f) f.Modal)
+                    lForm.BeginInvoke(Sub() lForm.Close())
+                Next
+            End Sub
         Dim lWatcher As New Thread(
             Sub()
                 Dim lLast As IAsyncResult = Nothing, lBefore As Form() = {}
@@ -60,6 +68,10 @@ Friend Module Ui
                     Dim lForm As Form = Nothing
                     Do While lForm Is Nothing
                         If booStop Then Return
+                        If Now > dtLimit Then
+                            CloseDialogs()
+                            Return
+                        End If
                         Thread.Sleep(50)
                         lForm = Shown().LastOrDefault(Function(f) f.Text = lAns.Title AndAlso
                             (lLast Is Nothing OrElse lLast.IsCompleted OrElse Not lBefore.Contains(f)))
@@ -80,15 +92,12 @@ Friend Module Ui
         lWatcher.IsBackground = True
         lWatcher.Start()
         act()
-        Dim dtLimit As Date = Now.AddSeconds(30)
         Do Until lWatcher.Join(0) AndAlso lResults.All(Function(r) r.IsCompleted) AndAlso (done Is Nothing OrElse done())
             Application.DoEvents()
             Thread.Sleep(20)
             If Now > dtLimit Then
                 booStop = True
-                For Each lForm As Form In Shown().Where(Function(f) f.Modal)
-                    lForm.BeginInvoke(Sub() lForm.Close())
-                Next
+                CloseDialogs()
                 Throw New TimeoutException("Windows answered: " & String.Join(" | ", lSaid) & "; still open: " &
                     String.Join(" | ", Shown().Select(Function(f) f.Text)))
             End If
