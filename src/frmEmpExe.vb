@@ -184,9 +184,9 @@ Public Class frmEmpExe
                 ' Set before the thread starts, so a second OK click, the browse buttons and
                 ' closing the form are all refused until CallImport's Finally clears it.
                 lbooProcessing = True
-                ' CallImport runs on a worker thread and reads txtXmlFileName, txtOutputFolder and
-                ' chkValOnly again. The browse buttons refuse to change paths while lbooProcessing
-                ' is set.
+                ' CallImport runs on a worker thread and reads chkValOnly again. It leaves the text
+                ' boxes and the status bar to this thread. The browse buttons refuse to change paths
+                ' while lbooProcessing is set.
                 Dim newThread As New Thread(AddressOf CallImport)
                 newThread.Start()
             End If
@@ -422,13 +422,13 @@ Public Class frmEmpExe
             ' CSV is True only for a .csv file in CSV mode, so an XML file after a CSV file is
             ' read as XML again.
             litsXmlRet.CSV = lbooCSV And _
-                (Path.GetExtension(Me.txtXmlFileName.Text).ToUpper = ".CSV")
+                (Path.GetExtension(lstrXMLFileName).ToUpper = ".CSV")
             litsXmlRet.ValOnly = Me.chkValOnly.Checked
             theLog.LogAny("Sending " & lstrXMLFileName & " to Import function")
             ' Import returns False when it succeeds and True when it fails. The branches below
             ' follow that inverted sense.
             Dim lbooAns As Boolean = litsXmlRet.Import(lstrXMLFileName, lxmlOption)
-            lPanel1.Text = "Complete."
+            Me.Invoke(New MethodInvoker(Sub() lPanel1.Text = "Complete."))
             Dim lstrErrRprt As String
             Dim lstrOutFile As String
             Dim lstrMsg As String
@@ -448,7 +448,7 @@ Public Class frmEmpExe
                         lintFileNum = FreeFile()
                         'Need out location of lodgement ref file
                         'Filename is same as xml file with extention changed
-                        lstrOutFile = txtOutputFolder.Text & "\" & _
+                        lstrOutFile = Me.Invoke(New Func(Of String)(Function() txtOutputFolder.Text)) & "\" & _
                             Path.GetFileName(litsXmlRet.OutputFile)
                         ' Drops the last seven characters of the output file name and appends
                         ' ".lodgRef". For example "Out\ABC.123456" becomes "Out\ABC.lodgRef". A
@@ -528,7 +528,7 @@ Public Class frmEmpExe
         Finally
             ' Always runs, including after the validate-only Exit Sub and after errors, so the
             ' form is usable again.
-            lPanel1.Text = "Idle..."
+            Me.Invoke(New MethodInvoker(Sub() lPanel1.Text = "Idle..."))
             lbooProcessing = False
         End Try
     End Sub
