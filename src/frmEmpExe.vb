@@ -133,10 +133,13 @@ Public Class frmEmpExe
                 If chkValOnly.Checked = True Then llngSaveChk = 1
                 ' Reloaded first. Only keys 0 to 5 are set here before saving.
                 lIni.Load()
+                ' This form has no control for the option, so the stored value is kept.
+                Dim lstrSaveOptSett As String = "0"
+                lIni.GetValue(gKeys(4), lstrSaveOptSett)
+                llngSaveOptSett = Val(lstrSaveOptSett)
                 lIni.SetValue(gKeys(0), Me.txtXmlFileName.Text)
                 lIni.SetValue(gKeys(2), Me.txtOutputFolder.Text)
                 lIni.SetValue(gKeys(1), Me.txtErrRprt.Text)
-                ' This form never assigns llngSaveOptSett, so it is always saved as "0".
                 lIni.SetValue(gKeys(4), CStr(llngSaveOptSett))
                 lIni.SetValue(gKeys(3), CStr(llngSaveOutType))
                 lIni.SetValue(gKeys(5), CStr(llngSaveChk))
@@ -271,6 +274,7 @@ Public Class frmEmpExe
                         Dim lstrVal As String
                         lstrVal = "The selected path is too long. Please try a shorter path name."
                         MsgBox(lstrVal, MsgBoxStyle.Information, "Path")
+                        Exit Sub
                     End If
                     txtErrRprt.Text = .SelectedPath
                 End If
@@ -302,6 +306,7 @@ Public Class frmEmpExe
                         Dim lstrVal As String
                         lstrVal = "The selected path is too long. Please try a shorter path name."
                         MsgBox(lstrVal, MsgBoxStyle.Information, "Path")
+                        Exit Sub
                     End If
                     txtOutputFolder.Text = .SelectedPath
                 End If

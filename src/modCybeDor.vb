@@ -41,9 +41,8 @@ Module modCybeDor
 #Region " Main Entry "
 	Sub Main()
 		Try
-			' gExeDir records the working directory at startup, which Windows sets from how the
-			' program was launched.
-			gExeDir = System.IO.Directory.GetCurrentDirectory
+			' gExeDir records the folder that holds the program.
+			gExeDir = Application.StartupPath
 			Dim tmpFrm As New frmEmpExe
 			tmpFrm.ShowDialog()
 		Catch ex As Exception
