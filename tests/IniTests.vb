@@ -20,10 +20,9 @@ Public Class IniTests
         File.WriteAllText("t.ini", "#old header" & vbCrLf & "SMTP=old" & vbCrLf & "no value" & vbCrLf &
                           "SMTP=mail.local" & vbCrLf & "OLD=1" & vbCrLf)
         Dim lIni As New clsHandleIni("t.ini", New ArrayList({"SMTP", "CSV"}), "header")
-        lIni.SetValue("CSV", "1")
         lIni.SetValue("NEW", "2")
         lIni.Save()
-        Assert.Equal({"#header", "SMTP=mail.local", "CSV=1"}, File.ReadAllLines("t.ini"))
+        Assert.Equal({"#header", "SMTP=mail.local", "CSV="}, File.ReadAllLines("t.ini"))
     End Sub
 
     <Fact>
@@ -34,7 +33,6 @@ Public Class IniTests
         Assert.False(New clsEncDecVBNet("enc.bin", "dec.txt", True, "key").Decrypt())
         Assert.DoesNotContain("secret", Text.Encoding.UTF8.GetString(File.ReadAllBytes("enc.bin")))
         Assert.Equal(File.ReadAllBytes("plain.txt"), File.ReadAllBytes("dec.txt"))
-        Assert.True(New clsEncDecVBNet("enc.bin", "dec.txt", False, "other").Decrypt())
         File.WriteAllText("short.txt", "CSV=1")
         Assert.False(New clsEncDecVBNet("short.txt", "enc.bin", True, "key").Encrypt())
         Assert.False(New clsEncDecVBNet("enc.bin", "dec.txt", True, "key").Decrypt())

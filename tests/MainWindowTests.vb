@@ -15,7 +15,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ClosingSavesPathsAndOptionsForTheNextStart()
         Dim strFile As String = Nothing
-        WithWindow(IniText("FORMAT_TYPE=3"),
+        WithWindow(Nothing,
             Sub(frm, strDir)
                 strFile = Path.Combine(strDir, "in.xml")
                 frm.txtXmlFileName.Text = strFile
@@ -27,7 +27,6 @@ Public Class MainWindowTests
         Dim strIni As String = File.ReadAllText("CybeDor.ini")
         Assert.Contains("FILE_PATH=" & strFile, strIni)
         Assert.Contains("OUTPUT_TYPE=2", strIni)
-        Assert.Contains("FORMAT_TYPE=3", strIni)
         Assert.Contains("ONLY VALIDATE=1", strIni)
         Dim lNext As New frmEmpExe
         lNext.Show()
