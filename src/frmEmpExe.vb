@@ -20,8 +20,8 @@ Public Class frmEmpExe
             lPanel1.Text = "Idle..."
             'Add any initialization after the InitializeComponent() call
             lListSettings = New ArrayList
-            ' gKeys order is relied on by index: 0 file, 1 error folder, 2 output folder, 3 output
-            ' type, 4 option, 5 validate only, 6 to 11 mail and proxy, 12 bypass, 13 view, 14 CSV.
+            ' The list holds every key in gKeys order. Each setting is reached as gKeys(eKEYS...),
+            ' so eKEYS must follow that order.
             For Each lstrStr As String In gKeys
                 lListSettings.Add(lstrStr)
             Next
@@ -66,19 +66,19 @@ Public Class frmEmpExe
             theLog.LogEventsIn()
 
             lIni.Load()
-            lIni.GetValue(gKeys(0), Me.txtXmlFileName.Text)
-            lIni.GetValue(gKeys(2), Me.txtOutputFolder.Text)
-            lIni.GetValue(gKeys(1), Me.txtErrRprt.Text)
+            lIni.GetValue(gKeys(eKEYS.eFILEPATH), Me.txtXmlFileName.Text)
+            lIni.GetValue(gKeys(eKEYS.eOUTPATH), Me.txtOutputFolder.Text)
+            lIni.GetValue(gKeys(eKEYS.eERRPATH), Me.txtErrRprt.Text)
             Dim lstrOutType As String
             Dim lstrOptSett As String
             Dim llngOptSett As Integer
             Dim llngOutType As Integer
             Dim llngChk As String
             Dim lstrCSV As String
-            lIni.GetValue(gKeys(3), lstrOutType)
-            lIni.GetValue(gKeys(4), lstrOptSett)
-            lIni.GetValue(gKeys(5), llngChk)
-            lIni.GetValue(gKeys(14), lstrCSV)
+            lIni.GetValue(gKeys(eKEYS.eOUTTYPE), lstrOutType)
+            lIni.GetValue(gKeys(eKEYS.eFORMAT), lstrOptSett)
+            lIni.GetValue(gKeys(eKEYS.eVALONLY), llngChk)
+            lIni.GetValue(gKeys(eKEYS.eCSV), lstrCSV)
             ' CInt and CBool throw on non-numeric ini text. The Catch then skips the rest of
             ' loading, so the radio buttons keep the designer default (By NET).
             If lstrOutType <> "" Then llngOutType = CInt(lstrOutType)
@@ -86,7 +86,7 @@ Public Class frmEmpExe
             ' Setting Checked raises chkValOnly_CheckedChanged, which disables the output radio
             ' buttons.
             If llngChk <> "" Then Me.chkValOnly.Checked = CBool(llngChk)
-            ' OnClosing never writes key 14, so CSV mode changes only through the ini.
+            ' OnClosing never writes the CSV key, so CSV mode changes only through the ini.
             If lstrCSV <> "" Then lbooCSV = CBool(lstrCSV)
             If lbooCSV = True Then
                 Me.Label1.Text = "CSV/XML File"
@@ -131,18 +131,18 @@ Public Class frmEmpExe
                 If radFile.Checked = True Then llngSaveOutType = 2
                 If radEmail.Checked = True Then llngSaveOutType = 3
                 If chkValOnly.Checked = True Then llngSaveChk = 1
-                ' Reloaded first. Only keys 0 to 5 are set here before saving.
+                ' Reloaded first. Only keys eFILEPATH to eVALONLY are set here before saving.
                 lIni.Load()
                 ' This form has no control for the option, so the stored value is kept.
                 Dim lstrSaveOptSett As String = "0"
-                lIni.GetValue(gKeys(4), lstrSaveOptSett)
+                lIni.GetValue(gKeys(eKEYS.eFORMAT), lstrSaveOptSett)
                 llngSaveOptSett = Val(lstrSaveOptSett)
-                lIni.SetValue(gKeys(0), Me.txtXmlFileName.Text)
-                lIni.SetValue(gKeys(2), Me.txtOutputFolder.Text)
-                lIni.SetValue(gKeys(1), Me.txtErrRprt.Text)
-                lIni.SetValue(gKeys(4), CStr(llngSaveOptSett))
-                lIni.SetValue(gKeys(3), CStr(llngSaveOutType))
-                lIni.SetValue(gKeys(5), CStr(llngSaveChk))
+                lIni.SetValue(gKeys(eKEYS.eFILEPATH), Me.txtXmlFileName.Text)
+                lIni.SetValue(gKeys(eKEYS.eOUTPATH), Me.txtOutputFolder.Text)
+                lIni.SetValue(gKeys(eKEYS.eERRPATH), Me.txtErrRprt.Text)
+                lIni.SetValue(gKeys(eKEYS.eFORMAT), CStr(llngSaveOptSett))
+                lIni.SetValue(gKeys(eKEYS.eOUTTYPE), CStr(llngSaveOutType))
+                lIni.SetValue(gKeys(eKEYS.eVALONLY), CStr(llngSaveChk))
                 lIni.Save()
             End If
             theLog.LogEventsOut()
@@ -411,19 +411,19 @@ Public Class frmEmpExe
             litsXmlRet.BYPASS = False
             litsXmlRet.VIEW = False
             Dim lstrBypass As String
-            lIni.GetValue(gKeys(12), lstrBypass)
+            lIni.GetValue(gKeys(eKEYS.eBYPASS), lstrBypass)
             ' Only the exact value "1" turns this on. A missing or any other value means False.
             litsXmlRet.BYPASS = (lstrBypass = "1")
             Dim lstrView As String
-            lIni.GetValue(gKeys(13), lstrView)
+            lIni.GetValue(gKeys(eKEYS.eVIEW), lstrView)
             litsXmlRet.VIEW = (lstrView = "1")
 
-            lIni.GetValue(gKeys(6), litsXmlRet.SMTP)
-            lIni.GetValue(gKeys(7), litsXmlRet.EMAIL)
-            lIni.GetValue(gKeys(11), litsXmlRet.DOMAIN)
-            lIni.GetValue(gKeys(8), litsXmlRet.PROXY)
-            lIni.GetValue(gKeys(9), litsXmlRet.PWORD)
-            lIni.GetValue(gKeys(10), litsXmlRet.UNAME)
+            lIni.GetValue(gKeys(eKEYS.eSMTP), litsXmlRet.SMTP)
+            lIni.GetValue(gKeys(eKEYS.eEMAIL), litsXmlRet.EMAIL)
+            lIni.GetValue(gKeys(eKEYS.eDOMAIN), litsXmlRet.DOMAIN)
+            lIni.GetValue(gKeys(eKEYS.ePROXY), litsXmlRet.PROXY)
+            lIni.GetValue(gKeys(eKEYS.ePWORD), litsXmlRet.PWORD)
+            lIni.GetValue(gKeys(eKEYS.eUNAME), litsXmlRet.UNAME)
             ' CSV is True only for a .csv file in CSV mode, so an XML file after a CSV file is
             ' read as XML again.
             litsXmlRet.CSV = lbooCSV And _

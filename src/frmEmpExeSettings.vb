@@ -41,18 +41,18 @@ Partial Public Class frmEmpExeSettings
                     Return
                 End If
             End If
-            lIni.SetValue(gKeys(6), txtSMTP.Text)
-            lIni.SetValue(gKeys(7), txtEmailAddr.Text)
-            lIni.SetValue(gKeys(8), txtProxy.Text)
-            lIni.SetValue(gKeys(10), txtUserName.Text)
-            lIni.SetValue(gKeys(9), txtPassword.Text)
-            lIni.SetValue(gKeys(11), txtDomain.Text)
+            lIni.SetValue(gKeys(eKEYS.eSMTP), txtSMTP.Text)
+            lIni.SetValue(gKeys(eKEYS.eEMAIL), txtEmailAddr.Text)
+            lIni.SetValue(gKeys(eKEYS.ePROXY), txtProxy.Text)
+            lIni.SetValue(gKeys(eKEYS.eUNAME), txtUserName.Text)
+            lIni.SetValue(gKeys(eKEYS.ePWORD), txtPassword.Text)
+            lIni.SetValue(gKeys(eKEYS.eDOMAIN), txtDomain.Text)
             Dim lstr As String = IIf(chkBypass.Checked = True, "1", "0")
-            lIni.SetValue(gKeys(12), lstr)
+            lIni.SetValue(gKeys(eKEYS.eBYPASS), lstr)
             Dim lstrView As String = IIf(chkView.Checked = True, "1", "0")
-            lIni.SetValue(gKeys(13), lstrView)
+            lIni.SetValue(gKeys(eKEYS.eVIEW), lstrView)
             Dim lstrEncrypt As String = IIf(chkEncrypt.Checked = True, "1", "0")
-            lIni.SetValue(gKeys(15), lstrEncrypt)
+            lIni.SetValue(gKeys(eKEYS.eENCRYPT), lstrEncrypt)
             ' The encrypt flag matches the stored value: "1" gives True and "0" gives False.
             lIni.SetEncrypt = CBool(lstrEncrypt)
             lIni.Save()
@@ -73,26 +73,26 @@ Partial Public Class frmEmpExeSettings
 
                 lIni.Load()
 
-                lIni.GetValue(gKeys(6), txtSMTP.Text)
-                lIni.GetValue(gKeys(7), txtEmailAddr.Text)
-                lIni.GetValue(gKeys(8), txtProxy.Text)
-                lIni.GetValue(gKeys(10), txtUserName.Text)
-                lIni.GetValue(gKeys(9), txtPassword.Text)
-                lIni.GetValue(gKeys(11), txtDomain.Text)
-                lIni.GetValue(gKeys(12), lstr)
+                lIni.GetValue(gKeys(eKEYS.eSMTP), txtSMTP.Text)
+                lIni.GetValue(gKeys(eKEYS.eEMAIL), txtEmailAddr.Text)
+                lIni.GetValue(gKeys(eKEYS.ePROXY), txtProxy.Text)
+                lIni.GetValue(gKeys(eKEYS.eUNAME), txtUserName.Text)
+                lIni.GetValue(gKeys(eKEYS.ePWORD), txtPassword.Text)
+                lIni.GetValue(gKeys(eKEYS.eDOMAIN), txtDomain.Text)
+                lIni.GetValue(gKeys(eKEYS.eBYPASS), lstr)
                 chkBypass.Checked = False
                 ' Any value other than "1", including a missing one, leaves the box unchecked.
                 If lstr = "1" Then
                     chkBypass.Checked = True
                 End If
 
-                lIni.GetValue(gKeys(13), lstrView)
+                lIni.GetValue(gKeys(eKEYS.eVIEW), lstrView)
                 chkView.Checked = False
                 If lstrView = "1" Then
                     chkView.Checked = True
                 End If
 
-                lIni.GetValue(gKeys(15), lstrEncrypt)
+                lIni.GetValue(gKeys(eKEYS.eENCRYPT), lstrEncrypt)
                 chkEncrypt.Checked = False
                 If lstrEncrypt = "1" Then
                     chkEncrypt.Checked = True
