@@ -63,7 +63,7 @@ Public Class clsDebugLog
         Dim mi As MethodBase
         Dim typ As Type
         Dim stf As StackFrame
-        Dim str As StackTrace
+        Dim st As StackTrace
         Dim strFunc As String
         Dim strDT As String
         Dim ltht As clsLogEventsThread
@@ -76,8 +76,8 @@ Public Class clsDebugLog
             End If
 
             If lbooDebugOn = True Then
-                str = New StackTrace()
-                stf = str.GetFrame(2)
+                st = New StackTrace()
+                stf = st.GetFrame(2)
                 mi = stf.GetMethod
                 typ = mi.ReflectedType
 

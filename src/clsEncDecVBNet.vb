@@ -142,18 +142,18 @@ Public Class clsEncDecVBNet
             Dim ue As New UnicodeEncoding()
             bytSource = ue.GetBytes(strSource)
             ' Calculate the hash
-            Dim theSHA1 As New SHA256Managed()
+            Dim theSHA256 As New SHA256Managed()
 
-            bytHash = theSHA1.ComputeHash(bytSource)
+            bytHash = theSHA256.ComputeHash(bytSource)
             Return (bytHash)
         Catch ex As Exception
             If lbooDispErr = True Then
                 Call ITAXError("", "")
             End If
-            Dim lstrErr() As Byte
-            lstrErr = New Byte(0) {}
-            lstrErr(0) = 0
-            Return (lstrErr)
+            Dim bytErr() As Byte
+            bytErr = New Byte(0) {}
+            bytErr(0) = 0
+            Return (bytErr)
         End Try
 
     End Function

@@ -168,7 +168,7 @@ Public Class clsHandleIni
 
 	Public Function Save() As Boolean
 		' 
-		Dim strKey As String, strVal As String
+		Dim strKey As String, strLine As String
 		Dim booFailed As Boolean
 
 		' The Finally block calls Encrypt even after an early return, moving whatever the working
@@ -207,8 +207,8 @@ Public Class clsHandleIni
 			For Each strKey In lListKeys
 				' Only the text between the first and second "=" is read back, so "PASSWORD=a=b"
 				' loads as "a".
-				strVal = strKey & "=" & CStr(lHashVals(strKey))
-				lStrmWrtr.WriteLine(strVal)
+				strLine = strKey & "=" & CStr(lHashVals(strKey))
+				lStrmWrtr.WriteLine(strLine)
 			Next
 
 			theLog.LogEventsOut()

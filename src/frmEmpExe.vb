@@ -73,11 +73,11 @@ Public Class frmEmpExe
             Dim lstrOptSett As String
             Dim llngOptSett As Integer
             Dim llngOutType As Integer
-            Dim llngChk As String
+            Dim lstrChk As String
             Dim lstrCSV As String
             lIni.GetValue(gKeys(eKEYS.eOUTTYPE), lstrOutType)
             lIni.GetValue(gKeys(eKEYS.eFORMAT), lstrOptSett)
-            lIni.GetValue(gKeys(eKEYS.eVALONLY), llngChk)
+            lIni.GetValue(gKeys(eKEYS.eVALONLY), lstrChk)
             lIni.GetValue(gKeys(eKEYS.eCSV), lstrCSV)
             ' CInt and CBool throw on non-numeric ini text. The Catch then skips the rest of
             ' loading, so the radio buttons keep the designer default (By NET).
@@ -85,7 +85,7 @@ Public Class frmEmpExe
             If lstrOptSett <> "" Then llngOptSett = CInt(lstrOptSett)
             ' Setting Checked raises chkValOnly_CheckedChanged, which disables the output radio
             ' buttons.
-            If llngChk <> "" Then Me.chkValOnly.Checked = CBool(llngChk)
+            If lstrChk <> "" Then Me.chkValOnly.Checked = CBool(lstrChk)
             ' OnClosing never writes the CSV key, so CSV mode changes only through the ini.
             If lstrCSV <> "" Then lbooCSV = CBool(lstrCSV)
             If lbooCSV = True Then

@@ -47,8 +47,8 @@ Partial Public Class frmEmpExeSettings
             lIni.SetValue(gKeys(eKEYS.eUNAME), txtUserName.Text)
             lIni.SetValue(gKeys(eKEYS.ePWORD), txtPassword.Text)
             lIni.SetValue(gKeys(eKEYS.eDOMAIN), txtDomain.Text)
-            Dim lstr As String = IIf(chkBypass.Checked = True, "1", "0")
-            lIni.SetValue(gKeys(eKEYS.eBYPASS), lstr)
+            Dim lstrBypass As String = IIf(chkBypass.Checked = True, "1", "0")
+            lIni.SetValue(gKeys(eKEYS.eBYPASS), lstrBypass)
             Dim lstrView As String = IIf(chkView.Checked = True, "1", "0")
             lIni.SetValue(gKeys(eKEYS.eVIEW), lstrView)
             Dim lstrEncrypt As String = IIf(chkEncrypt.Checked = True, "1", "0")
@@ -62,11 +62,11 @@ Partial Public Class frmEmpExeSettings
         End Try
     End Sub
 
-    Private Sub frmEUSDSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmEmpExeSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
             'Load the current settings
-            Dim lstr As String
+            Dim lstrBypass As String
             Dim lstrView As String
             Dim lstrEncrypt As String
             Try
@@ -79,10 +79,10 @@ Partial Public Class frmEmpExeSettings
                 lIni.GetValue(gKeys(eKEYS.eUNAME), txtUserName.Text)
                 lIni.GetValue(gKeys(eKEYS.ePWORD), txtPassword.Text)
                 lIni.GetValue(gKeys(eKEYS.eDOMAIN), txtDomain.Text)
-                lIni.GetValue(gKeys(eKEYS.eBYPASS), lstr)
+                lIni.GetValue(gKeys(eKEYS.eBYPASS), lstrBypass)
                 chkBypass.Checked = False
                 ' Any value other than "1", including a missing one, leaves the box unchecked.
-                If lstr = "1" Then
+                If lstrBypass = "1" Then
                     chkBypass.Checked = True
                 End If
 

@@ -44,10 +44,10 @@ Module modgITAXError
 		Dim strErrDesc As String
 		Dim strMsg As String
 		Dim strError As String
-		Dim strTmp As String
-		Dim bytTmp As MsgBoxStyle
-		Dim [MyBase] As Reflection.MethodBase
-		Dim MyType As Type
+		Dim strTitle As String
+		Dim msgStyle As MsgBoxStyle
+		Dim mi As Reflection.MethodBase
+		Dim typ As Type
 		Dim sf As StackFrame
 		Dim st As StackTrace
 
@@ -57,15 +57,15 @@ Module modgITAXError
 			' Frame 0 is ITAXError itself and frame 1 is its direct caller. When it is called
 			' through a helper, the helper is the one named.
 			sf = st.GetFrame(1)
-			[MyBase] = sf.GetMethod
-			MyType = [MyBase].ReflectedType
+			mi = sf.GetMethod
+			typ = mi.ReflectedType
 
 			If IN_Form = "" Then
-				IN_Form = MyType.FullName
+				IN_Form = typ.FullName
 			End If
 
 			If IN_Module = "" Then
-				IN_Module = [MyBase].Name
+				IN_Module = mi.Name
 			End If
 
 
@@ -140,30 +140,30 @@ Module modgITAXError
 			End If
 
 			If IN_Module = "" Then
-				strTmp = "An error occured!"
+				strTitle = "An error occured!"
 			Else
-				strTmp = "An error occured in " & IN_Module
+				strTitle = "An error occured in " & IN_Module
 			End If
-			strTmp = strTmp & " on " & Trim(IN_Form)
+			strTitle = strTitle & " on " & Trim(IN_Form)
 
 			If gERR_NOTU_S = "Y" Then
-				' An unmatched severity leaves bytTmp at 0, which is vbOKOnly with no icon.
+				' An unmatched severity leaves msgStyle at 0, which is vbOKOnly with no icon.
 				Select Case gERR_SEVR_S
 					Case ERR_TERM_S
-						bytTmp = vbCritical + vbOKOnly
+						msgStyle = vbCritical + vbOKOnly
 					Case ERR_SERV_S
-						bytTmp = vbExclamation + vbAbortRetryIgnore
+						msgStyle = vbExclamation + vbAbortRetryIgnore
 						strError = strError & "Press 'Abort' to stop execution of this procedure." & vbCrLf & _
 								"Press 'Retry' to retry executing the offending statement " & _
 								"again." & vbCrLf & "Press 'Ignore' to continue executing from " & _
 								"where the error occured." & vbCrLf
 					Case ERR_INFO_S
-						bytTmp = vbInformation + vbOKOnly
+						msgStyle = vbInformation + vbOKOnly
 					Case ERR_WARN_S
-						bytTmp = vbInformation + vbOKOnly
+						msgStyle = vbInformation + vbOKOnly
 				End Select
 
-				ITAXError = MsgBox(strError, bytTmp, strTmp)
+				ITAXError = MsgBox(strError, msgStyle, strTitle)
 			End If
 			gITAXErrorActive = False
 			gERR_TEXT_S = ""
