@@ -58,7 +58,7 @@ Public Class clsEncDecVBNet
             While (lngBytesProcessed < lngSize)
                 intLen = lFin.Read(bytBuffer, 0, 4096)
                 lCrStream.Write(bytBuffer, 0, intLen)
-                lngBytesProcessed = Convert.ToInt32(lngBytesProcessed + intLen / RMCrypto.BlockSize * RMCrypto.BlockSize)
+                lngBytesProcessed = lngBytesProcessed + intLen
             End While
             If lngBytesProcessed = 0 Then
                 Return (True)
@@ -110,7 +110,7 @@ Public Class clsEncDecVBNet
             While (lngBytesProcessed < lngSize)
                 intLen = lFin.Read(bytBuffer, 0, 4096)
                 lCrStream.Write(bytBuffer, 0, intLen)
-                lngBytesProcessed = Convert.ToInt32(lngBytesProcessed + intLen / RMCrypto.BlockSize * RMCrypto.BlockSize)
+                lngBytesProcessed = lngBytesProcessed + intLen
             End While
 
         Catch ex As Exception
@@ -150,10 +150,7 @@ Public Class clsEncDecVBNet
             If lbooDispErr = True Then
                 Call ITAXError("", "")
             End If
-            Dim bytErr() As Byte
-            bytErr = New Byte(0) {}
-            bytErr(0) = 0
-            Return (bytErr)
+            Return New Byte(0) {}
         End Try
 
     End Function

@@ -105,7 +105,7 @@ Module modgITAXError
 				gERR_NODE_S = strErrSource
 			End If
 
-			If Trim(Trim(strErrSource)) <> "" Then gERR_NODE_S = strErrSource
+			If Trim(strErrSource) <> "" Then gERR_NODE_S = strErrSource
 
 			If gERR_NOTF_S = "" Then gERR_NOTF_S = "Y"
 			' Warnings default to no box. Whenever gERR_NOTU_S is not "Y", no box is shown and the
